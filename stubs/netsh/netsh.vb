@@ -1,0 +1,31 @@
+' Stand-in for Windows' netsh.exe, which is not here. It opens no port: it keeps each firewall rule
+' that it is asked to add, under HKLM\System\CurrentControlSet\Services\SharedAccess\Parameters\
+' FirewallPolicy\FirewallRules of Mono's emulated registry, one value a rule holding its name and
+' program, and refuses any other command as netsh does.
+Imports Microsoft.Win32
+
+Module Netsh
+    Function Main(ByVal args() As String) As Integer
+        Dim command As String = Join(args, " ")
+        Dim name As String = Nothing
+        Dim program As String = Nothing
+        If LCase(command).StartsWith("advfirewall firewall add rule ") Then
+            For Each arg As String In args
+                If LCase(arg).StartsWith("name=") Then name = arg.Substring(5)
+                If LCase(arg).StartsWith("program=") Then program = arg.Substring(8)
+            Next
+        ElseIf LCase(command).StartsWith("firewall add allowedprogram ") AndAlso args.Length >= 5 Then
+            program = args(3)
+            name = args(4)
+        End If
+        If name Is Nothing OrElse program Is Nothing Then
+            Console.WriteLine("The following command was not found: " & command & ".")
+            Return 1
+        End If
+        Dim rules As RegistryKey = Registry.LocalMachine.CreateSubKey("System\CurrentControlSet\Services\SharedAccess\Parameters\FirewallPolicy\FirewallRules")
+        rules.SetValue("{" & Guid.NewGuid().ToString() & "}", "v2.10|Action=Allow|Active=TRUE|Dir=In|App=" & program & "|Name=" & name & "|")
+        rules.Close()
+        Console.WriteLine("Ok.")
+        Return 0
+    End Function
+End Module
