@@ -24,11 +24,11 @@ Public Class frmMain
         ProcessRunHidden("sc.exe", "create AirPrint binPath= """ & InstallDir & "airprint.exe -s"" depend= ""Bonjour Service"" start= auto")
         ProcessRunHidden("sc.exe", "start AirPrint")
         ProcessRunHidden("netsh.exe", "advfirewall firewall add rule name=""AirPrint for Windows"" dir=in action=allow program=""" & InstallDir & "airprint.exe"" enable=yes")
-        ProcessRunHidden("netsh.exe", "netsh firewall add allowedprogram """ & InstallDir & "airprint.exe"" ""AirPrint for Windows"" ENABLE")
+        ProcessRunHidden("netsh.exe", "firewall add allowedprogram """ & InstallDir & "airprint.exe"" ""AirPrint for Windows"" ENABLE")
     End Sub
     ''' <summary>
-    ''' Starts the process without waiting for it or checking its exit code. Failures to start are
-    ''' ignored.
+    ''' Runs the process and waits for it, so that the next command sees its result. Its exit code
+    ''' is not checked and failures to start are ignored.
     ''' </summary>
     Sub ProcessRunHidden(ByVal ProcessFile As String, ByVal ProcessArgs As String)
         If AppStartup = False Then
@@ -38,6 +38,7 @@ Public Class frmMain
                 proc.StartInfo.FileName = ProcessFile
                 proc.StartInfo.Arguments = ProcessArgs
                 proc.Start()
+                proc.WaitForExit()
             Catch ex As Exception
             End Try
         End If
@@ -115,8 +116,8 @@ Public Class frmMain
     Sub ServiceConfig(ByVal ServiceName As String, ByVal StartupType As String)
         Try
             If AppStartup = False Then
-                Shell("sc.exe config " & ServiceName & " start= " & StartupType, AppWinStyle.Hide, False)
-                ' Every type other than Disabled also starts the service.
+                Shell("sc.exe config " & ServiceName & " start= " & Replace(StartupType, "Manual", "demand"), AppWinStyle.Hide, True)
+                ' Every type other than Disabled also starts the service, once the type is set.
                 If LCase(StartupType) = "disabled" Then
                     ServiceManager(ServiceName, False)
                 Else
@@ -152,7 +153,10 @@ Public Class frmMain
         Try
             Dim MyRegistry As RegistryKey = Nothing
             MyRegistry = My.Computer.Registry.LocalMachine
-            AirPrintServiceStatus = MyRegistry.OpenSubKey("System\CurrentControlSet\Services\AirPrint", True).GetValue("Start", "5").ToString
+            ' Closed after each read: Mono's registry keeps an open key's values as first read.
+            Using ServiceKey As RegistryKey = MyRegistry.OpenSubKey("System\CurrentControlSet\Services\AirPrint", True)
+                AirPrintServiceStatus = ServiceKey.GetValue("Start", "5").ToString
+            End Using
         Catch ex As Exception
         End Try
         Select Case AirPrintServiceStatus
