@@ -71,14 +71,17 @@ Public MustInherit Class FormTest
 
     ''' <summary>Waits for the stand-ins that the window started and did not wait for.</summary>
     Protected Shared Sub WaitForTools()
-        WaitFor(Function() Not Directory.GetDirectories("/proc").Any(Function(process) CommandLine(process).Contains("/stubs/")))
+        WaitFor(Function() Not Directory.GetDirectories("/proc").Any(AddressOf IsRunningTool))
     End Sub
 
-    Private Shared Function CommandLine(ByVal process As String) As String
+    ''' <summary>Whether /proc/N is a live child of this process: a tool it started, run yet or not.</summary>
+    Private Shared Function IsRunningTool(ByVal process As String) As Boolean
         Try
-            Return File.ReadAllText(process & "/cmdline")
+            Dim status As String = File.ReadAllText(process & "/stat")
+            Dim fields As String() = status.Substring(status.LastIndexOf(")"c) + 2).Split(" "c)
+            Return fields(0) <> "Z" AndAlso fields(1) = Diagnostics.Process.GetCurrentProcess().Id.ToString()
         Catch ex As Exception
-            Return ""
+            Return False
         End Try
     End Function
 

@@ -33,13 +33,15 @@ Public Class ServiceTests
     End Sub
 
     <Fact>
-    Sub StartupTypeManualKeepsTheServiceRunningAndDisabledStopsIt()
+    Sub StartupTypeManualAndAutoRunTheServiceAndDisabledStopsIt()
         OpenInstalled()
         Form.cboStartType.Text = "Manual"
         WaitFor(Function() Value(ServiceKey, "Start") = 3)
         Assert.Equal("RUNNING", State())
         Form.cboStartType.Text = "Disabled"
         WaitFor(Function() Value(ServiceKey, "Start") = 4 AndAlso State() = "STOPPED")
+        Form.cboStartType.Text = "Auto"
+        WaitFor(Function() Value(ServiceKey, "Start") = 2 AndAlso State() = "RUNNING")
     End Sub
 
     <Fact>

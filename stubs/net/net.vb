@@ -32,7 +32,7 @@ Module Net
             groups.RemoveAt(index)
             account.SetValue("Groups", groups.ToArray())
         End If
-        account.Close()
+        account.Flush()
         Console.WriteLine("The command completed successfully.")
         Return 0
     End Function

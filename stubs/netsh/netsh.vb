@@ -24,7 +24,7 @@ Module Netsh
         End If
         Dim rules As RegistryKey = Registry.LocalMachine.CreateSubKey("System\CurrentControlSet\Services\SharedAccess\Parameters\FirewallPolicy\FirewallRules")
         rules.SetValue("{" & Guid.NewGuid().ToString() & "}", "v2.10|Action=Allow|Active=TRUE|Dir=In|App=" & program & "|Name=" & name & "|")
-        rules.Close()
+        rules.Flush()
         Console.WriteLine("Ok.")
         Return 0
     End Function

@@ -43,7 +43,7 @@ Module Sc
         If command <> "create" AndAlso command <> "config" Then
             Console.WriteLine("SERVICE_NAME: " & name & vbCrLf & "        STATE              : " & service.GetValue("State"))
         End If
-        service.Close()
+        service.Flush()
         Return 0
     End Function
 
