@@ -89,6 +89,7 @@ Public Class frmMain
         If cboUserName.SelectedIndex = -1 Then
             cboUserName.SelectedIndex = 0
         End If
+        CheckLSASetting()
 
         TimerCheckStatus.Enabled = True
         ' Cleared last, so every control change from here on has real effects.
