@@ -85,8 +85,8 @@ Public MustInherit Class FormTest
         End Try
     End Function
 
-    Protected Shared Function Value(ByVal key As String, ByVal name As String, Optional ByVal root As RegistryKey = Nothing) As Object
-        Using opened As RegistryKey = If(root, Registry.LocalMachine).OpenSubKey(key)
+    Protected Shared Function Value(ByVal key As String, ByVal name As String) As Object
+        Using opened As RegistryKey = Registry.LocalMachine.OpenSubKey(key)
             Return If(opened Is Nothing, Nothing, opened.GetValue(name))
         End Using
     End Function

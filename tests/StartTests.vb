@@ -19,6 +19,7 @@ Public Class StartTests
         Assert.Equal("AirPrint", Form.cboUserName.Text)
         Assert.Equal("AirPrint", Form.txtAirPrintUser.Text)
         Assert.Equal("secret", Form.txtAirPrintPassword.Text)
+        Assert.Equal(saved, GetAllSettings(AppName, "Settings"))
         Form.Dispose()
 
         ' A saved choice that is no longer in the list falls back to the first item.
