@@ -18,6 +18,7 @@ Public MustInherit Class FormTest
     Protected Const RulesKey As String = "System\CurrentControlSet\Services\SharedAccess\Parameters\FirewallPolicy\FirewallRules"
     Protected Const LsaKey As String = "System\CurrentControlSet\Control\LSA"
     Protected Form As AirPrint_Installer.frmMain
+    Private Shared ReadOnly ThisProcess As String = Diagnostics.Process.GetCurrentProcess().Id.ToString()
 
     Sub New()
         Clean()
@@ -79,7 +80,7 @@ Public MustInherit Class FormTest
         Try
             Dim status As String = File.ReadAllText(process & "/stat")
             Dim fields As String() = status.Substring(status.LastIndexOf(")"c) + 2).Split(" "c)
-            Return fields(0) <> "Z" AndAlso fields(1) = Diagnostics.Process.GetCurrentProcess().Id.ToString()
+            Return fields(0) <> "Z" AndAlso fields(1) = ThisProcess
         Catch ex As Exception
             Return False
         End Try
