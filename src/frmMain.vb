@@ -19,9 +19,9 @@ Public Class frmMain
         CopyStreamToFile("airprint.exe", InstallDir & "airprint.exe")
         CopyStreamToFile("libairprint.dll", InstallDir & "libairprint.dll")
         CopyStreamToFile("XpdfPrint.dll", InstallDir & "XpdfPrint.dll")
-        ' sc.exe needs the space after each "name=". The quotes keep the path with spaces and its
-        ' -s argument as one binPath value.
-        ProcessRunHidden("sc.exe", "create AirPrint binPath= """ & InstallDir & "airprint.exe -s"" depend= ""Bonjour Service"" start= auto")
+        ' sc.exe needs the space after each "name=". The outer quotes keep the path with spaces and
+        ' its -s argument as one binPath value; the escaped inner ones quote the path within it.
+        ProcessRunHidden("sc.exe", "create AirPrint binPath= ""\""" & InstallDir & "airprint.exe\"" -s"" depend= ""Bonjour Service"" start= auto")
         ProcessRunHidden("sc.exe", "start AirPrint")
         ProcessRunHidden("netsh.exe", "advfirewall firewall add rule name=""AirPrint for Windows"" dir=in action=allow program=""" & InstallDir & "airprint.exe"" enable=yes")
         ProcessRunHidden("netsh.exe", "firewall add allowedprogram """ & InstallDir & "airprint.exe"" ""AirPrint for Windows"" ENABLE")

@@ -14,7 +14,7 @@ Public Class ServiceTests
             Assert.Equal(embedded.ToArray(), IO.File.ReadAllBytes(InstallDir & file))
         Next
         Assert.Equal(2, Value(ServiceKey, "Start"))
-        Assert.Equal(InstallDir & "airprint.exe -s", Value(ServiceKey, "ImagePath"))
+        Assert.Equal("""" & InstallDir & "airprint.exe"" -s", Value(ServiceKey, "ImagePath"))
         Assert.Equal({"Bonjour Service"}, Value(ServiceKey, "DependOnService"))
         Assert.Equal("RUNNING", State())
         Using rules As RegistryKey = Registry.LocalMachine.OpenSubKey(RulesKey)
