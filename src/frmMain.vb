@@ -217,6 +217,9 @@ Public Class frmMain
         Catch GeneralException As Exception
             MessageBox.Show("Please Try Removal Again." & vbCrLf & vbCrLf & GeneralException.Message)
         End Try
+        ' Windows deletes a service that is still running once it stops.
+        ProcessRunHidden("sc.exe", "delete AirPrint")
+        ProcessRunHidden("netsh.exe", "advfirewall firewall delete rule name=""AirPrint for Windows""")
     End Sub
 
     Private Sub linkMimetro_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles linkMimetro.LinkClicked

@@ -64,11 +64,14 @@ Public Class ServiceTests
     End Sub
 
     <Fact>
-    Sub RemoveStopsTheServiceAndDeletesItsFiles()
+    Sub RemoveStopsAndDeletesTheServiceItsFilesAndItsFirewallRules()
         OpenInstalled()
         Form.cmdRemoveService.PerformClick()
         Assert.Empty(Directory.GetFiles(InstallDir))
-        WaitFor(Function() Form.cmdInstall.Enabled AndAlso State() = "STOPPED")
+        Using rules As RegistryKey = Registry.LocalMachine.OpenSubKey(RulesKey)
+            Assert.Empty(rules.GetValueNames())
+        End Using
+        WaitFor(Function() Form.cmdInstall.Enabled AndAlso Value(ServiceKey, "Start") Is Nothing)
         Assert.False(Form.cmdRemoveService.Enabled)
     End Sub
 End Class

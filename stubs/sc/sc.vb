@@ -1,7 +1,8 @@
 ' Stand-in for Windows' sc.exe, the service control tool, which is not here. It runs no service:
 ' it keeps each service where Windows keeps it, in HKLM\System\CurrentControlSet\Services\<name>
 ' of Mono's emulated registry (Start, ImagePath, DependOnService), and its running state in the
-' value State there. It refuses what sc refuses, with sc's error numbers and a non-zero exit.
+' value State there. A service deleted while it runs is marked (DeleteFlag) and goes once it
+' stops, as on Windows. It refuses what sc refuses, with sc's error numbers and a non-zero exit.
 Imports Microsoft.Win32
 
 Module Sc
@@ -39,9 +40,17 @@ Module Sc
             Return Fail("StartService", 1058, "The service cannot be started, either because it is disabled or because it has no enabled devices associated with it.")
         ElseIf command = "start" OrElse command = "stop" Then
             service.SetValue("State", If(command = "start", "RUNNING", "STOPPED"))
+        ElseIf command = "delete" Then
+            service.SetValue("DeleteFlag", 1)
+            Console.WriteLine("[SC] DeleteService SUCCESS")
         End If
-        If command <> "create" AndAlso command <> "config" Then
+        If command = "start" OrElse command = "stop" Then
             Console.WriteLine("SERVICE_NAME: " & name & vbCrLf & "        STATE              : " & service.GetValue("State"))
+        End If
+        If service.GetValue("DeleteFlag") = 1 AndAlso service.GetValue("State") = "STOPPED" Then
+            service.Close()
+            services.DeleteSubKeyTree(name)
+            Return 0
         End If
         service.Flush()
         Return 0
