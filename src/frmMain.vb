@@ -5,9 +5,9 @@ Imports Microsoft.Win32
 Public Class frmMain
     Dim InstallDir As String = My.Computer.FileSystem.SpecialDirectories.ProgramFiles & "\AirPrint\"
     ''' <summary>
-    ''' True only while frmMain_Load runs. ProcessRunHidden, ServiceConfig, SaveValueDWORD and
-    ''' SaveSettingIfOK do nothing while it is set, so handlers raised by filling the controls
-    ''' change no setting and run no command.
+    ''' True while frmMain_Load runs and while the status tick sets cboStartType. ProcessRunHidden,
+    ''' ServiceConfig, SaveValueDWORD and SaveSettingIfOK do nothing while it is set, so handlers
+    ''' raised by filling the controls change no setting and run no command.
     ''' </summary>
     Dim AppStartup As Boolean
     Private Sub cmdInstall_Click(ByVal sender As System.Object, _
@@ -45,12 +45,13 @@ Public Class frmMain
     End Sub
     Sub CopyStreamToFile(ByVal StreamName As String, ByVal FileName As String)
         Try
-            Dim stream As Stream = GetEmbededFile(StreamName)
-            Dim fileStream As FileStream = New FileStream(FileName, FileMode.OpenOrCreate)
-            For i As Long = 1 To stream.Length
-                fileStream.WriteByte(CType(stream.ReadByte(), Byte))
-            Next
-            fileStream.Close()
+            Using stream As Stream = GetEmbededFile(StreamName)
+                Using fileStream As FileStream = New FileStream(FileName, FileMode.Create)
+                    For i As Long = 1 To stream.Length
+                        fileStream.WriteByte(CType(stream.ReadByte(), Byte))
+                    Next
+                End Using
+            End Using
         Catch ex As Exception
             MessageBox.Show(ex.Message & " - " & FileName)
         End Try
@@ -160,14 +161,14 @@ Public Class frmMain
             End Using
         Catch ex As Exception
         End Try
+        AppStartup = True
         Select Case AirPrintServiceStatus
             Case "5"
                 cmdStartService.Enabled = False
                 cboStartType.Enabled = False
             Case "4" 'Disabled
-                ' Changing the selection raises cboStartType_SelectedIndexChanged, which runs
-                ' sc.exe config again with the same type. An unchanged selection raises nothing on
-                ' each 2000 ms tick.
+                ' Changing the selection raises cboStartType_SelectedIndexChanged, which does
+                ' nothing while AppStartup is set: only the user's choice configures the service.
                 cboStartType.Text = "Disabled"
                 cboStartType.Enabled = True
             Case "3" 'Manual
@@ -181,6 +182,7 @@ Public Class frmMain
             Case "0" 'Boot
                 cboStartType.Enabled = True
         End Select
+        AppStartup = False
         ' Installed state follows only the presence of airprint.exe, not the service registration.
         If System.IO.File.Exists(InstallDir & "airprint.exe") Then
             cmdStopService.Enabled = True
@@ -311,7 +313,7 @@ Public Class frmMain
                 ProcessRunHidden("net.exe", "user """ & txtAirPrintUser.Text & """ """ & txtAirPrintPassword.Text & """ /add")
                 ProcessRunHidden("net.exe", "user """ & txtAirPrintUser.Text & """ /fullname:""AirPrint User"" /active:yes")
                 'Remove User From Users Group
-                ProcessRunHidden("net.exe", "localgroup users " & txtAirPrintUser.Text & " /delete")
+                ProcessRunHidden("net.exe", "localgroup users """ & txtAirPrintUser.Text & """ /delete")
                 ' Checking the box raises chkAllowNoPass_CheckedChanged, which writes
                 ' LimitBlankPasswordUse = 0 so a blank password can be used over the network.
                 If txtAirPrintPassword.Text = "" Then
