@@ -311,7 +311,7 @@ Public Class frmMain
                 SaveSettingIfOK("UserName", txtAirPrintUser.Text)
                 SaveSettingIfOK("Password", ProtectSetting(txtAirPrintPassword.Text))
                 ProcessRunHidden("net.exe", "user """ & txtAirPrintUser.Text & """ """ & txtAirPrintPassword.Text & """ /add")
-                ProcessRunHidden("net.exe", "user """ & txtAirPrintUser.Text & """ /fullname:""AirPrint User"" /active:yes")
+                ProcessRunHidden("net.exe", "user """ & txtAirPrintUser.Text & """ """ & txtAirPrintPassword.Text & """ /fullname:""AirPrint User"" /active:yes")
                 'Remove User From Users Group
                 ProcessRunHidden("net.exe", "localgroup users """ & txtAirPrintUser.Text & """ /delete")
                 ' Checking the box raises chkAllowNoPass_CheckedChanged, which writes

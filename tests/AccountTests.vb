@@ -54,8 +54,10 @@ Public Class AccountTests
     End Sub
 
     <Fact>
-    Sub UpdateWithABlankPasswordAllowsBlankPasswords()
-        UpdateAirPrint("")
+    Sub UpdateToABlankPasswordAllowsBlankPasswords()
+        UpdateAirPrint("secret")
+        Form.txtAirPrintPassword.Text = ""
+        ClosingMessages(AddressOf Form.cmdUpdateUsername.PerformClick)
         Assert.Equal(1, Account("AirPrint", "BlankPassword"))
         Assert.True(Form.chkAllowNoPass.Checked)
         Assert.Equal(0, Value(LsaKey, "LimitBlankPasswordUse"))

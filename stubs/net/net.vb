@@ -21,6 +21,7 @@ Module Net
         ElseIf account Is Nothing Then
             Return Fail(2221, "The user name could not be found.")
         ElseIf command = "user" Then
+            If args.Length > 2 AndAlso Not args(2).StartsWith("/") Then account.SetValue("BlankPassword", If(args(2) <> "", 0, 1))
             For Each arg As String In args
                 If LCase(arg).StartsWith("/fullname:") Then account.SetValue("FullName", arg.Substring(10))
                 If LCase(arg).StartsWith("/active:") Then account.SetValue("Active", If(LCase(arg) = "/active:yes", 1, 0))
