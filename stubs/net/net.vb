@@ -14,24 +14,25 @@ Module Net
         If command = "user" AndAlso LCase(args(args.Length - 1)) = "/add" Then
             If account IsNot Nothing Then Return Fail(2224, "The account already exists.")
             account = users.CreateSubKey(name)
-            account.SetValue("BlankPassword", If(args.Length = 4 AndAlso args(2) <> "", 0, 1))
+            account.SetValue("BlankPassword", 1)
             account.SetValue("FullName", "")
             account.SetValue("Active", 1)
             account.SetValue("Groups", New String() {"Users"})
         ElseIf account Is Nothing Then
             Return Fail(2221, "The user name could not be found.")
-        ElseIf command = "user" Then
-            If args.Length > 2 AndAlso Not args(2).StartsWith("/") Then account.SetValue("BlankPassword", If(args(2) <> "", 0, 1))
-            For Each arg As String In args
-                If LCase(arg).StartsWith("/fullname:") Then account.SetValue("FullName", arg.Substring(10))
-                If LCase(arg).StartsWith("/active:") Then account.SetValue("Active", If(LCase(arg) = "/active:yes", 1, 0))
-            Next
         ElseIf command = "localgroup" AndAlso LCase(args(3)) = "/delete" Then
             Dim groups As New List(Of String)(CType(account.GetValue("Groups"), String()))
             Dim index As Integer = groups.FindIndex(Function(group) LCase(group) = LCase(args(1)))
             If index < 0 Then Return Fail(1377, "The specified account name is not a member of the group.")
             groups.RemoveAt(index)
             account.SetValue("Groups", groups.ToArray())
+        End If
+        If command = "user" Then
+            If args.Length > 2 AndAlso Not args(2).StartsWith("/") Then account.SetValue("BlankPassword", If(args(2) <> "", 0, 1))
+            For Each arg As String In args
+                If LCase(arg).StartsWith("/fullname:") Then account.SetValue("FullName", arg.Substring(10))
+                If LCase(arg).StartsWith("/active:") Then account.SetValue("Active", If(LCase(arg) = "/active:yes", 1, 0))
+            Next
         End If
         account.Flush()
         Console.WriteLine("The command completed successfully.")

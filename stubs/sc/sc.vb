@@ -40,12 +40,10 @@ Module Sc
             Return Fail("StartService", 1058, "The service cannot be started, either because it is disabled or because it has no enabled devices associated with it.")
         ElseIf command = "start" OrElse command = "stop" Then
             service.SetValue("State", If(command = "start", "RUNNING", "STOPPED"))
+            Console.WriteLine("SERVICE_NAME: " & name & vbCrLf & "        STATE              : " & service.GetValue("State"))
         ElseIf command = "delete" Then
             service.SetValue("DeleteFlag", 1)
             Console.WriteLine("[SC] DeleteService SUCCESS")
-        End If
-        If command = "start" OrElse command = "stop" Then
-            Console.WriteLine("SERVICE_NAME: " & name & vbCrLf & "        STATE              : " & service.GetValue("State"))
         End If
         If service.GetValue("DeleteFlag") = 1 AndAlso service.GetValue("State") = "STOPPED" Then
             service.Close()
