@@ -330,7 +330,7 @@ Public Class frmMain
         MsgBox("You may need to restart your for these settings to take effect.", MsgBoxStyle.OkOnly + MsgBoxStyle.Information, "AirPrint User Account")
     End Sub
 
-    Private Sub txtGuestAccount_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkGuestAccount.CheckedChanged
+    Private Sub chkGuestAccount_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkGuestAccount.CheckedChanged
         CheckGuestAccountStatus()
     End Sub
     Sub CheckGuestAccountStatus()
