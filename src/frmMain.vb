@@ -100,8 +100,7 @@ Public Class frmMain
     Sub CheckLSASetting()
         Dim LimitBlankPasswordUse As String = "5"
         Try
-            Dim MyRegistry As RegistryKey = Nothing
-            MyRegistry = My.Computer.Registry.LocalMachine
+            Dim MyRegistry As RegistryKey = My.Computer.Registry.LocalMachine
             ' 1 blocks network logons to accounts with blank passwords, 0 allows them. Any other
             ' value, or a failed read, leaves the checkbox as it is.
             LimitBlankPasswordUse = MyRegistry.OpenSubKey("System\CurrentControlSet\Control\LSA", True).GetValue("LimitBlankPasswordUse", "1").ToString
@@ -153,8 +152,7 @@ Public Class frmMain
         ' any read fails, and means the service is not installed.
         Dim AirPrintServiceStatus As String = "5"
         Try
-            Dim MyRegistry As RegistryKey = Nothing
-            MyRegistry = My.Computer.Registry.LocalMachine
+            Dim MyRegistry As RegistryKey = My.Computer.Registry.LocalMachine
             ' Closed after each read: Mono's registry keeps an open key's values as first read.
             Using ServiceKey As RegistryKey = MyRegistry.OpenSubKey("System\CurrentControlSet\Services\AirPrint", True)
                 AirPrintServiceStatus = ServiceKey.GetValue("Start", "5").ToString
